@@ -952,7 +952,7 @@ Public Class F_MAIN
         ' InStr compares the year as decimal text, so "2010" is found anywhere in the line,
         ' including inside a longer number.
         For i = 1998 To 2050
-            If InStr(1, restop, i) <> 0 Then
+            If InStr(1, restop, CStr(i)) <> 0 Then
                 y = y + 1
                 Exit For
             End If
