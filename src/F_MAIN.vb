@@ -6,7 +6,7 @@ Public Class F_MAIN
     ''' Captured when the form is constructed, so text already on the clipboard at launch is never
     ''' read.
     ''' </summary>
-    Private s_Data As IDataObject = Clipboard.GetDataObject()
+    Private s_Data As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
     Private spStr_old As String = Nothing
     Private start_Str As String = s_Data.GetData(DataFormats.Text)
     Private Flag_Stop As Integer
@@ -55,7 +55,7 @@ Public Class F_MAIN
                         F_VIEW_MODE = 3
                         ' The text on the clipboard when watching starts is stored as already
                         ' read, so only text copied afterwards is spoken.
-                        Dim rdata As IDataObject = Clipboard.GetDataObject()
+                        Dim rdata As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
                         temp_Str = rdata.GetData(DataFormats.Text)
                         sp_Str = temp_Str
                     Case Else
@@ -232,7 +232,7 @@ Public Class F_MAIN
             Timer1.Enabled = True
         End If
 
-        rdata = Clipboard.GetDataObject()
+        rdata = If(Clipboard.GetDataObject(), New DataObject)
         Dim word(1000) As String
 
         i = 0
@@ -373,7 +373,7 @@ Public Class F_MAIN
         Select Case F_VIEW_MODE
             Case 1
                 F_VIEW_MODE = 3
-                rdata = Clipboard.GetDataObject()
+                rdata = If(Clipboard.GetDataObject(), New DataObject)
                 temp_Str = rdata.GetData(DataFormats.Text)
                 sp_Str = temp_Str
             Case 2, 3
@@ -760,7 +760,7 @@ Public Class F_MAIN
         Select Case F_VIEW_MODE
             Case 2
                 F_VIEW_MODE = 3
-                Dim rdata As IDataObject = Clipboard.GetDataObject()
+                Dim rdata As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
                 temp_Str = rdata.GetData(DataFormats.Text)
                 sp_Str = temp_Str
             Case 3
