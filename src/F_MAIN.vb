@@ -857,7 +857,7 @@ Public Class F_MAIN
         x = 1
         ' Empty lines are kept as bare markers so the line breaks survive. A line that passes
         ' nich_restop_check is cut down to its leading number.
-        For y = 0 To btm_point
+        For y = 0 To btm_point - 1
             If word(y) = "" Then
                 mae_res = mae_res & word(y) & strKaigyou
             Else
