@@ -685,11 +685,11 @@ Public Class F_MAIN
         COUNT_FORM_SIZE_MIN_TIME = FORM_SIZE_MIN_TIME
     End Sub
 
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
         COUNT_FORM_SIZE_MIN_TIME = FORM_SIZE_MIN_TIME
     End Sub
 
-    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click
         COUNT_FORM_SIZE_MIN_TIME = FORM_SIZE_MIN_TIME
     End Sub
 
