@@ -107,11 +107,7 @@ Public Class SettingsTests
 
     ''' <summary>Runs xdotool against the program's windows on this display.</summary>
     Private Shared Function Xdotool(arguments As String) As String
-        Dim info As New ProcessStartInfo("timeout", "20 xdotool " & arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(info)
-            Xdotool = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
-        End Using
+        Return Run("timeout", "20 xdotool " & arguments).Trim()
     End Function
 
     ''' <summary>Clicks the middle of the first window whose name is name, waiting for it.</summary>

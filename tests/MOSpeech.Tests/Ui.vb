@@ -41,6 +41,7 @@ Module Ui
                              Directory.CreateDirectory(WavDir)
                              Environment.SetEnvironmentVariable("SAPI_WAV_DIR", WavDir)
                              Clipboard.Clear()
+                             Application.DoEvents() ' Mono ends its own hold on the clipboard here.
                              MOSpeech.My.Settings.Reset()
                              MOSpeech.My.Settings.Japanese_Voice = japanese
                              MOSpeech.My.Settings.English_Voice = english
@@ -111,6 +112,7 @@ Module Ui
 
     ''' <summary>Copies text from another program, as a user does.</summary>
     Sub Copy(text As String)
+        ' Its output is not read: xclip stays in the background with it until it loses the clipboard.
         Dim info As New ProcessStartInfo("xclip", "-selection clipboard") With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using xclip = Process.Start(info)
@@ -119,7 +121,20 @@ Module Ui
             xclip.StandardInput.Close()
             xclip.WaitForExit()
         End Using
+        ' Its background part takes the clipboard after the first part has ended.
+        Assert.True(Pump(Function() Run("xclip", "-o -selection clipboard") = text, 10))
     End Sub
+
+    ''' <summary>Runs a program to its end and returns what it printed.</summary>
+    Function Run(program As String, arguments As String) As String
+        Dim info As New ProcessStartInfo(program, arguments) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True,
+            .StandardOutputEncoding = System.Text.Encoding.UTF8}
+        Using p = Process.Start(info)
+            Run = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Function
 
     ''' <summary>Pumps messages until condition holds; False after the timeout.</summary>
     Function Pump(condition As Func(Of Boolean), Optional seconds As Double = 30) As Boolean
