@@ -54,10 +54,7 @@ Public Class SettingsTests
                          form.B_JPN_SELECT.PerformClick()
                          Assert.Equal("Japanese English_(Great_Britain)", form.T_V_JPN.Text & " " & form.T_V_ENG.Text)
                          Assert.Equal("Japanese English_(Great_Britain)", MOSpeech.My.Settings.Japanese_Voice & " " & MOSpeech.My.Settings.English_Voice)
-                         Raise(form, "OnDoubleClick", EventArgs.Empty)
-                         Copy(japanese)
-                         Assert.True(Pump(Function() Wavs().Length = 1))
-                         Assert.Equal(Speech("Japanese", 6, 100, japanese), File.ReadAllBytes(Wavs()(0)))
+                         Assert.Equal(Speech("Japanese", 6, 100, japanese), ReadAloud(form, japanese))
                      End Sub, "English_(America)", "English_(America)")
     End Sub
 
@@ -71,10 +68,7 @@ Public Class SettingsTests
                          With MOSpeech.My.Settings
                              Assert.Equal({3, 9, 4}, { .Japanese_Rate, .English_Rate, .Voice_Volume})
                          End With
-                         Raise(form, "OnDoubleClick", EventArgs.Empty)
-                         Copy(english)
-                         Assert.True(Pump(Function() Wavs().Length = 1))
-                         Assert.Equal(Speech("English_(America)", 8, 40, english), File.ReadAllBytes(Wavs()(0)))
+                         Assert.Equal(Speech("English_(America)", 8, 40, english), ReadAloud(form, english))
                      End Sub)
     End Sub
 

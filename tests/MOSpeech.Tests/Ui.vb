@@ -159,6 +159,14 @@ Module Ui
         Next
     End Sub
 
+    ''' <summary>Starts watching from the panel as a user does, copies text, and returns its WAV.</summary>
+    Function ReadAloud(form As F_MAIN, text As String) As Byte()
+        Raise(form, "OnDoubleClick", EventArgs.Empty)
+        Copy(text)
+        Assert.True(Pump(Function() Wavs().Length = 1))
+        Return File.ReadAllBytes(Wavs()(0))
+    End Function
+
     ''' <summary>What the speech stand-in writes for text with that voice, rate and volume.</summary>
     Function Speech(voice As String, rate As Integer, volume As Integer, text As String) As Byte()
         Dim speaker As New Sapi.SpVoice With {.Rate = rate, .Volume = volume}
