@@ -251,7 +251,7 @@ Public Class F_MAIN
                 If MOTICK_TIMER <= 0 Then
                     F_VIEW(F_VIEW_MODE)
                     MO_TICK = Not (MO_TICK)
-                    MOTICK_TIMER = 1000
+                    MOTICK_TIMER = MOTICK_INTERVAL
                 End If
             Case 2
                 If Me.Opacity >= FORM_OP_MIN Then
