@@ -220,7 +220,7 @@ Public Class F_MAIN
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim i, l, SP_VOICE_ID, SP_Rate, Iresult, SP_VOICE_VOL, b As Integer
+        Dim SP_VOICE_ID, SP_Rate, Iresult, SP_VOICE_VOL, b As Integer
         Dim rdata As IDataObject
 
         ' The startup message runs on the first tick, after Load has stored the fallback voices.
@@ -233,9 +233,7 @@ Public Class F_MAIN
         End If
 
         rdata = If(Clipboard.GetDataObject(), New DataObject)
-        Dim word(1000) As String
 
-        i = 0
         Flag_Stop = 1
 
         Select Case F_VIEW_MODE
@@ -304,7 +302,6 @@ Public Class F_MAIN
                         ' Set before nich, which may change it to "2ch".
                         Me.L_LNG.Text = "Japanese"
                         sp_Str = nich(sp_Str)
-                        l = Len(sp_Str)
                         sp_Str = PDF_JPN(sp_Str)
                         Me.L_LNG.ForeColor = Color.Black
                         Me.L_LNG.Visible = True
@@ -318,7 +315,6 @@ Public Class F_MAIN
                 ' Setting 0 to 10 becomes SAPI volume 0 to 100.
                 SP_VOICE_VOL = My.Settings.Voice_Volume * 10
                 Spv_Obj.Volume = SP_VOICE_VOL
-                l = Len(sp_Str)
                 ' Flag 1 is SVSFlagsAsync, so Speak returns at once. The loop below then waits in
                 ' 10 ms steps while pumping messages, which keeps stop and pause responsive.
                 Spv_Obj.Speak(sp_Str, 1)
@@ -774,12 +770,9 @@ Public Class F_MAIN
     ''' Returns 1 when an open form has exactly that title, otherwise 0.
     ''' </summary>
     Function CheckFormOpen(ByVal FNAME As String) As Integer
-        Dim i As Integer = 0
-
         For Each f As Form In My.Application.OpenForms
             If f.Text = FNAME Then
-                i = 1
-                Return i
+                Return 1
             End If
         Next
 
@@ -800,9 +793,7 @@ Public Class F_MAIN
         Dim word(3000) As String
         Dim st_point(3000) As Integer
 
-        Dim atena_start As Integer
-
-        Dim x, y, btm_point, StrLen, ky_point, http_point As Integer
+        Dim x, y, btm_point, StrLen, http_point As Integer
 
         ' Every CRLF becomes the marker. Below, st_point holds 1-based marker positions, and x =
         ' st_point + 6 is the first character after a marker. Substring(st_point + 5) is that same
@@ -811,9 +802,7 @@ Public Class F_MAIN
         res = Replace(res, vbCrLf, strKaigyou)
 
         StrLen = Len(res)
-        atena_start = InStrRev(res, strKaigyou)
 
-        ky_point = InStr(1, res, strKaigyou)
         x = 1
         For y = 1 To 2999
             st_point(y) = InStr(x, res, strKaigyou)
@@ -854,7 +843,6 @@ Public Class F_MAIN
             End If
         Next
 
-        x = 1
         ' Empty lines are kept as bare markers so the line breaks survive. A line that passes
         ' nich_restop_check is cut down to its leading number.
         For y = 0 To btm_point - 1
@@ -875,8 +863,6 @@ Public Class F_MAIN
         Next
         mae_res = mae_res & word(btm_point + 1)
         passin = mae_res
-        StrLen = Len(mae_res)
-
         StrLen = Len(passin)
         For y = 1 To StrLen
             ' Stops 8 characters before the end so the 7-character Substring below stays in range.
