@@ -220,7 +220,7 @@ Public Class F_MAIN
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim SP_VOICE_ID, SP_Rate, Iresult, SP_VOICE_VOL, b As Integer
+        Dim SP_VOICE_ID, SP_Rate, b As Integer
         Dim rdata As IDataObject
 
         ' The startup message runs on the first tick, after Load has stored the fallback voices.
@@ -282,9 +282,7 @@ Public Class F_MAIN
                 F_VIEW(F_VIEW_MODE)
                 sp_Str = temp_Str
 
-                Iresult = EJANL(sp_Str)
-
-                Select Case Iresult
+                Select Case EJANL(sp_Str)
                     Case 0
                         SP_VOICE_ID = GetVoiceID(My.Settings.English_Voice)
                         ' Settings 0 to 10 map to SAPI rates -10 to 10: 5 gives 0, and 10 gives
@@ -313,8 +311,7 @@ Public Class F_MAIN
                 Spv_Obj.Voice = Spv_Obj.GetVoices.Item(SP_VOICE_ID)
                 Spv_Obj.Rate = SP_Rate
                 ' Setting 0 to 10 becomes SAPI volume 0 to 100.
-                SP_VOICE_VOL = My.Settings.Voice_Volume * 10
-                Spv_Obj.Volume = SP_VOICE_VOL
+                Spv_Obj.Volume = My.Settings.Voice_Volume * 10
                 ' Flag 1 is SVSFlagsAsync, so Speak returns at once. The loop below then waits in
                 ' 10 ms steps while pumping messages, which keeps stop and pause responsive.
                 Spv_Obj.Speak(sp_Str, 1)
